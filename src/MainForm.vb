@@ -187,6 +187,11 @@ Partial Public Class MainForm
     ''' The Count argument is not used. EnableDisable flips Connect off and Disconnect on.
     ''' </summary>
     Public Sub ShowComplete(ByVal Count As Integer)
+        ' Raised on the loader thread: queued on the UI thread after the progress updates.
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Integer)(AddressOf ShowComplete), Count)
+            Return
+        End If
         StatusBar1.Text = StatusBar1.Text & " ** Complete!"
         EnableDisable()
         Cursor = Cursors.Default

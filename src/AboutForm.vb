@@ -6,7 +6,7 @@ Public Class AboutForm
         ) Handles MyBase.Load
         'Program name and version come from the assembly
         lblProductName.Text = Application.ProductName
-        lblVersion.Text = "Version " & Application.ProductVersion
+        lblVersion.Text = "Version " & My.Application.Info.Version.ToString
     End Sub
 
 End Class

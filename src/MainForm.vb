@@ -310,7 +310,7 @@ Partial Public Class MainForm
         ConnectionInfo.Password = ""
         ConnectionInfo.Cn = Nothing
         TreeView1.Nodes.Clear()
-        ListView1.Clear()
+        ListView1.Items.Clear()
         DataGrid1.DataSource = Nothing
         UpdateStatusBar("Disconnected")
         lblTopLeft.Text = ""

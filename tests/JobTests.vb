@@ -117,6 +117,7 @@ Public Class JobTests
             Assert.Equal("Disconnected", OnUi(main, Function() main.StatusBar1.Text))
             Assert.Equal(0, OnUi(main, Function() main.TreeView1.Nodes.Count))
             Assert.Equal(0, OnUi(main, Function() main.ListView1.Items.Count))
+            Assert.Equal(4, OnUi(main, Function() main.ListView1.Columns.Count))
             Assert.Null(OnUi(main, Function() main.DataGrid1.DataSource))
             Assert.Equal("", OnUi(main, Function() main.TextDisplay.Text))
             Assert.True(OnUi(main, Function() main.Connect.Enabled))
@@ -137,7 +138,7 @@ Public Class JobTests
             Dim shown As IAsyncResult = main.BeginInvoke(New MethodInvoker(AddressOf main.ShowAbout.PerformClick))
             Dim about As AboutForm = OpenForm(Of AboutForm)()
             Assert.Equal("DataExplorer", OnUi(about, Function() about.lblProductName.Text))
-            Assert.StartsWith("Version ", OnUi(about, Function() about.lblVersion.Text))
+            Assert.Matches("^Version \d", OnUi(about, Function() about.lblVersion.Text))
             about.Invoke(New MethodInvoker(AddressOf about.btnOK.PerformClick))
             'ShowDialog has returned
             WaitUntil(Function() shown.IsCompleted)

@@ -39,6 +39,8 @@ Partial Public Class MainForm
     Dim _updateThread As Thread
     Dim _updateThreadStart As New ThreadStart(AddressOf GetData)
     Dim _ds As DataSet
+    'Lets one GetData thread at a time use _ds
+    Dim _dataLock As New Object
     Dim _currentDatabase As String
     Dim _currentTableName As String
 #End Region
@@ -258,21 +260,23 @@ Partial Public Class MainForm
         Me.Cursor = Cursors.Default
     End Sub
     Public Sub GetData()
-        _ds = New DataSet()
-        _ds = _dbHelper.GetTableData(_currentDatabase, _currentTableName)
+        SyncLock _dataLock
+            _ds = New DataSet()
+            _ds = _dbHelper.GetTableData(_currentDatabase, _currentTableName)
 
-        ' With no tables BindData is not called, so the grid and schema list keep the previous
-        ' contents.
-        If _ds.Tables.Count > 0 Then
-            Dim updateDataGrid As New MethodInvoker(AddressOf BindData)
-            If DataGrid1.InvokeRequired Then
-                ' Invoke waits until BindData has finished on the UI thread before GetData
-                ' returns.
-                Invoke(updateDataGrid)
-            Else
-                BindData()
+            ' With no tables BindData is not called, so the grid and schema list keep the previous
+            ' contents.
+            If _ds.Tables.Count > 0 Then
+                Dim updateDataGrid As New MethodInvoker(AddressOf BindData)
+                If DataGrid1.InvokeRequired Then
+                    ' Invoke waits until BindData has finished on the UI thread before GetData
+                    ' returns.
+                    Invoke(updateDataGrid)
+                Else
+                    BindData()
+                End If
             End If
-        End If
+        End SyncLock
     End Sub
 
     Public Sub LoadTextData( _
@@ -290,8 +294,10 @@ Partial Public Class MainForm
         ) As String
         'TextBox proxy method for the DisplayText call
         Console.WriteLine("Async Delegate running on: " & Thread.CurrentThread.Name)
-        lblTextName.Text = "Database:  " & DatabaseName & Space(15) & "Object:  " & ProcName
-        TextDisplay.Text = _dbHelper.GetStoredProcedureText(DatabaseName, ProcName)
+        ' The controls are set on the UI thread; the text is read here.
+        Invoke(New MethodInvoker(Sub() lblTextName.Text = "Database:  " & DatabaseName & Space(15) & "Object:  " & ProcName))
+        Dim text As String = _dbHelper.GetStoredProcedureText(DatabaseName, ProcName)
+        Invoke(New MethodInvoker(Sub() TextDisplay.Text = text))
         Return Nothing
     End Function
     Private Sub ExitApp_Click( _

@@ -10,6 +10,7 @@ Public Class TreeClass
     Public Sub LoadDatabaseTree()
         Dim Ds As DataSet = _dbHelper.GetDatabases(ConnectionInfo.Cn)
         DatabaseCount = Ds.Tables(0).Rows.Count
+        CurrentCount = 0
         For Each dRow As DataRow In Ds.Tables(0).Rows
             Dim DatabaseNode As New TreeNode()
             With DatabaseNode

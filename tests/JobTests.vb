@@ -81,6 +81,31 @@ Public Class JobTests
                           "Total|System.Double|-1|True", "Note|System.String|100|True"}, _
                 OnUi(main, Function() main.ListView1.Items.Cast(Of ListViewItem)().Select( _
                     Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()))
+            'Two tables chosen one after the other before either has loaded: the last one is shown,
+            'and neither loader thread fails. The test host outlives a thread's unhandled exception,
+            'which would end the program, so the loader's exceptions are recorded.
+            Dim failure As Exception = Nothing
+            Dim loaderField As Reflection.FieldInfo = GetType(MainForm).GetField("_updateThreadStart", _
+                Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim loader As Threading.ThreadStart = CType(loaderField.GetValue(main), Threading.ThreadStart)
+            loaderField.SetValue(main, New Threading.ThreadStart(Sub()
+                                                                     Try
+                                                                         loader()
+                                                                     Catch ex As Exception
+                                                                         failure = ex
+                                                                     End Try
+                                                                 End Sub))
+            Dim customers As TreeNode = FindNode(main, "Shop", "Tables", "Customers")
+            Dim loans As TreeNode = FindNode(main, "Library", "Tables", "Loans")
+            main.Invoke(New MethodInvoker(Sub()
+                                              main.TreeView1.SelectedNode = customers
+                                              main.TreeView1.SelectedNode = loans
+                                              Threading.Thread.Sleep(1000)
+                                          End Sub))
+            WaitUntil(Function() OnUi(main, Function() main.ListView1.Items(0).Text = "LoanID"))
+            Threading.Thread.Sleep(1000)
+            Assert.Null(failure)
+            Assert.Equal("LoanID", OnUi(main, Function() CType(main.DataGrid1.DataSource, DataTable).Columns(0).ColumnName))
         Finally
             ExitProgram(main)
         End Try
@@ -89,6 +114,8 @@ Public Class JobTests
     <Fact>
     Public Sub SelectingAViewOrProcedureShowsItsText()
         Dim main As MainForm = Program.Start()
+        'As under a debugger on Windows: a control touched from another thread throws
+        Control.CheckForIllegalCrossThreadCalls = True
         Try
             ConnectAndLoad(main)
             Dim view As TreeNode = FindNode(main, "Library", "Views", "LateLoans")
@@ -102,6 +129,7 @@ Public Class JobTests
             WaitUntil(Function() OnUi(main, Function() main.TextDisplay.Text).StartsWith("CREATE PROCEDURE OrdersByCustomer @CustomerID int" & vbLf & "AS" & vbLf))
             Assert.EndsWith("WHERE CustomerID = @CustomerID", OnUi(main, Function() main.TextDisplay.Text))
         Finally
+            Control.CheckForIllegalCrossThreadCalls = False
             ExitProgram(main)
         End Try
     End Sub

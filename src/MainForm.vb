@@ -47,7 +47,7 @@ Partial Public Class MainForm
 
 #Region "Public Delegates"
     'Delegate to update progress bar in UI Thread
-    Public Delegate Sub UpdateProgressDelegate(ByVal Total As Integer, ByVal Count As Integer)
+    Public Delegate Sub UpdateProgressDelegate(ByVal Count As Integer, ByVal Total As Integer)
     'Delegate to update TreeView in UI Thread
     Public Delegate Sub UpdateUI( _
         ByRef nCurrent As TreeNode, _

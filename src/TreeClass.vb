@@ -47,12 +47,12 @@ Public Class TreeClass
                 Ds = _dbHelper.GetStoredProcedures(DatabaseName, ConnectionInfo.Cn)
         End Select
 
-        Dim Grandparent As New TreeNode(WhichOne)
-        With Grandparent
+        Dim ParentNode As New TreeNode(WhichOne)
+        With ParentNode
             .ImageIndex = 6
             .SelectedImageIndex = 6
         End With
-        RaiseEvent AddNode(CurrentNode, Grandparent, Nothing)
+        RaiseEvent AddNode(CurrentNode, ParentNode, Nothing)
         For Each dRow As DataRow In Ds.Tables(0).Rows
             Dim ChildNode As New TreeNode()
             With ChildNode
@@ -71,7 +71,7 @@ Public Class TreeClass
                         .SelectedImageIndex = 5
                 End Select
 
-                RaiseEvent AddNode(CurrentNode, Grandparent, ChildNode)
+                RaiseEvent AddNode(CurrentNode, ParentNode, ChildNode)
             End With
         Next
     End Sub

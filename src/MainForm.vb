@@ -97,7 +97,7 @@ Partial Public Class MainForm
             Catch ex As Exception
                 'Catch and show Exceptions that may be thrown 
                 'when things get crazy in the _thread
-                MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
@@ -145,7 +145,7 @@ Partial Public Class MainForm
             End If
         Catch ex As Exception
             'Catch and show exceptions that may be thrown from the UI method
-            MessageBox.Show(ex.Message.ToString, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
     End Sub
@@ -261,7 +261,6 @@ Partial Public Class MainForm
     End Sub
     Public Sub GetData()
         SyncLock _dataLock
-            _ds = New DataSet()
             _ds = _dbHelper.GetTableData(_currentDatabase, _currentTableName)
 
             ' With no tables BindData is not called, so the grid and schema list keep the previous
